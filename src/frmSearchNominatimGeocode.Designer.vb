@@ -1,0 +1,54 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmSearchNominatimGeocode
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.txtNominatimGeocode = New System.Windows.Forms.TextBox()
+        Me.SuspendLayout()
+        '
+        'txtNominatimGeocode
+        '
+        Me.txtNominatimGeocode.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.txtNominatimGeocode.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.txtNominatimGeocode.Location = New System.Drawing.Point(12, 48)
+        Me.txtNominatimGeocode.Multiline = True
+        Me.txtNominatimGeocode.Name = "txtNominatimGeocode"
+        Me.txtNominatimGeocode.ScrollBars = System.Windows.Forms.ScrollBars.Both
+        Me.txtNominatimGeocode.Size = New System.Drawing.Size(580, 235)
+        Me.txtNominatimGeocode.TabIndex = 0
+        '
+        'frmSearchNominatimGeocode
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(604, 295)
+        Me.Controls.Add(Me.txtNominatimGeocode)
+        Me.Name = "frmSearchNominatimGeocode"
+        Me.Text = "frmSearchNominatimGeocode"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents txtNominatimGeocode As System.Windows.Forms.TextBox
+End Class

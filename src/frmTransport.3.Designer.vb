@@ -1,0 +1,4 @@
+Partial Class frmTransport
+    Inherits System.Windows.Forms.Form
+
+End Class
