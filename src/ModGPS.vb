@@ -91,12 +91,12 @@ Module ModGPS
     End Function
 
     ''' <summary>
-    ''' This uses the same slot layout as the GeoNames lookup, but slot 3 is "Yahoo" and slot 5 is
-    ''' "0".
+    ''' Returns the eight slots that the other geocoders return: street, neighbourhood, city, the
+    ''' source "Yahoo", then "0" for the city, barangay and street IDs and the distance.
     ''' </summary>
     Function GetPlacebyYahoo(strLat, strLon, returnType)
         Dim strStreet, strBrgy, strCity As String
-        Dim strPlaceArray(5) As String
+        Dim strPlaceArray(7) As String
         'Will return strStreet,strBrgy,strCity,ServiceProvider,AreaServiceCode,GeoCode
         Dim strYahooQuery As String = "http://where.yahooapis.com/geocode?q=" & strLat & ",+" & strLon & "&gflags=R&appid=YOUR_YAHOO_APP_ID"
         Dim Response As String = GetPageAsString(New System.Uri(strYahooQuery))
@@ -106,6 +106,8 @@ Module ModGPS
         strPlaceArray(3) = "Yahoo"
         strPlaceArray(4) = "0"
         strPlaceArray(5) = "0"
+        strPlaceArray(6) = "0"
+        strPlaceArray(7) = "0"
 
         If Response <> "0" Then
             ' The offsets 7, 8, 14 and 6 are the lengths of the opening tags being skipped.

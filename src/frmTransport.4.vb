@@ -46,7 +46,7 @@ Partial Public Class frmTransport
 
         Catch ex As Exception
 
-            If ex.Message = "Invalid length parameter passed to the LEFT or SUBSTRING function." Then
+            If ex.Message.Contains("Invalid length parameter passed to the LEFT or SUBSTRING function.") Then
                 row = Nothing
             ElseIf ex.Message.ToString.Contains("Conversion failed when converting the nvarchar value") Then
                 row = Nothing

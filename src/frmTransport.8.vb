@@ -5,7 +5,7 @@ Partial Public Class frmTransport
 
         dgTransaction.Columns.Add("Time", "Time_Parsed")
         dgTransaction.Columns.Add("gpsTime", "GPSTime")
-        dgTransaction.Columns.Add("GPSrow", "GPSRow")
+        dgTransaction.Columns.Add("GPSRow", "GPSRow")
         dgTransaction.Columns.Add("Power", "Power")
         dgTransaction.Columns.Add("PlateNumber", "PlateNumber")
         dgTransaction.Columns.Add("Transaction", "Transaction")
