@@ -143,6 +143,14 @@ Public Module TestDb
         Return String.Join(vbLf, frm.dgErrorLogs.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join(" | ", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) Convert.ToString(c.Value)))))
     End Function
 
+    ''' <summary>
+    ''' A click on a control, wherever it is shown (a button on a tab that isn't open takes no
+    ''' PerformClick).
+    ''' </summary>
+    Public Sub Click(ByVal control As Control)
+        CallPrivate(control, "OnClick", EventArgs.Empty)
+    End Sub
+
     Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
         Dim method As MethodInfo = target.GetType().GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).
             First(Function(m) m.Name = name AndAlso m.GetParameters().Length = args.Length)

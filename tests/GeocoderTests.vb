@@ -1,0 +1,74 @@
+''' <summary>
+''' The geocoders' replies as the program parses them, from the started web stand-in.
+''' </summary>
+Public Class GeocoderTests
+    <Fact>
+    Public Sub GoogleReplyGivesNamesAndIDsAndSendsTheNewCity()
+        Reset()
+        Dim uploads As String = IO.Path.Combine(If(Environment.GetEnvironmentVariable("STUBS_STATE"), "/tmp/smsparser-stubs"), "uploads.txt")
+        Dim uploadedBefore As Integer = If(IO.File.Exists(uploads), IO.File.ReadAllLines(uploads).Length, 0)
+        Dim frm = OpenTransporter()
+        Click(frm.btnRefreshGeoCodeServerList)
+        Dim place As String() = CType(frm.GetPlaceByGoogle("14.5548", "121.0245", 0), String())
+        Assert.Equal("Ayala Avenue", place(0))
+        Assert.Equal("Bel-Air", place(1))
+        Assert.Equal("Makati", place(2))
+        Assert.Equal("Google", place(3))
+        Assert.Equal(Scalar("SELECT id FROM libCity WHERE City = 'Makati'").ToString(), place(4).ToString())
+        Assert.Equal(Scalar("SELECT id FROM libStreet WHERE Street = 'Ayala Avenue'").ToString(), place(6).ToString())
+        Assert.Equal("Makati", frm.dgPlaces.Rows.Cast(Of DataGridViewRow)().Single(Function(r) r.Cells("PlaceType").Value.ToString() = "3").Cells("PlaceName").Value)
+        Assert.Equal(place(4).ToString() & "|Makati", IO.File.ReadAllLines(uploads).Skip(uploadedBefore).Single())
+        Assert.Equal("", ErrorLog(frm))
+        frm.MdiParent.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NominatimFillsOnlyTheBlankPartsAndTagsThem()
+        Reset()
+        Dim frm = OpenTransporter()
+        Dim filled As String() = CType(CallPrivate(frm, "FillBlankPlacesWithNominatim", New String() {"", "", "Makati", "Google", "9", "", "", "0"}, "14.5548", "121.0245"), String())
+        Assert.Equal({"Ayala Avenue", "Bel-Air", "Makati", "NOMINATIMSTREETBARANGAY", "9", "1", "1", "0"}, filled)
+        filled = CType(CallPrivate(frm, "FillBlankPlacesWithNominatim", Nothing, "14.5869", "121.0564"), String())
+        Assert.Equal({"EDSA", "Wack-Wack Greenhills", "Mandaluyong", "NOMINATIMSTREETBARANGAYCITY"}, filled.Take(4))
+        filled = CType(CallPrivate(frm, "FillBlankPlacesWithNominatim", New String() {"Taft Avenue", "Malate", "MANILA", "Google", "0", "0", "0", "0"}, "14.5649", "120.9932"), String())
+        Assert.Equal({"Taft Avenue", "Malate", "Manila", "NOMINATIMCITY"}, filled.Take(4))
+        Assert.Equal("", ErrorLog(frm))
+        frm.MdiParent.Close()
+    End Sub
+
+    <Fact>
+    Public Sub YahooResultGoesThroughTheRotationToAGpsRow()
+        Reset()
+        Rotation("YAHOO", 1)
+        Dim carID As Integer = AddCar("YAH001", "+639170000001")
+        Dim messageID As Integer = AddMessage("+639170000001", DeviceBody("14.5875", "121.0760", Now))
+        Dim frm = OpenTransporter()
+        Poll(frm)
+        Assert.Equal("", ErrorLog(frm))
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM GPS WHERE MessageID = @p0", messageID)))
+        Assert.Equal("Ortigas Avenue", Scalar("SELECT LastKnownStreet FROM CARS WHERE ID = @p0", carID))
+        Assert.Equal("Yahoo", frm.dgTransaction.Rows(0).Cells("GeoCode").Value)
+        frm.MdiParent.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BackupServersAreTriedInTheirOrder()
+        Reset()
+        Dim frm = OpenTransporter()
+        Click(frm.btnRefreshGeoCodeServerList)
+        ' no saved point yet: DB10 finds nothing and GOOGLE answers
+        Dim place As String() = CType(CallPrivate(frm, "RunOnBackupServer", "DB10, GOOGLE", "14.5548", "121.0245"), String())
+        Assert.Equal("Google", place(3))
+        Exec("UPDATE libBarangay SET id = 1")
+        Exec("INSERT INTO GPS (Latitude, Longitude, StreetID, BarangayID, CityID, GeoCodeLocationDistance) VALUES (14.5548, 121.0245, 1, 1, 1, 0)")
+        ' now DB10 finds the saved point first
+        place = CType(CallPrivate(frm, "RunOnBackupServer", "DB10, GOOGLE", "14.5548", "121.0245"), String())
+        Assert.Equal({"Ayala Avenue", "Bel-Air", "Makati", "DB10"}, place.Take(4))
+        ' over the Google quota, a GOOGLE backup looks up saved points instead
+        frm.lblGoogleExceed.Text = "Daily Limit Exceeded"
+        place = CType(CallPrivate(frm, "RunOnBackupServer", "GOOGLE", "14.5548", "121.0245"), String())
+        Assert.Equal("DB25", place(3))
+        Assert.Equal("", ErrorLog(frm))
+        frm.MdiParent.Close()
+    End Sub
+End Class
