@@ -44,9 +44,10 @@ Public Module TestDb
         For Each table In {"Messages", "GPS", "CARS", "libStreet", "libBarangay", "libCity", "GeoCodeTransaction", "GoogleGeocodeRequest", "mapPlaceName"}
             Exec("TRUNCATE TABLE " & table)
         Next
-        Exec("UPDATE GeoCodeServer SET Activate = 0, Proportion = 0")
-        Exec("UPDATE GeoCodeServer SET Activate = 1, Proportion = 2, ServerBackup = 'DB10, GOOGLE' WHERE Server = 'DB05'")
-        Exec("UPDATE GeoCodeServer SET Activate = 1, Proportion = 1 WHERE Server IN ('GOOGLE', 'YAHOO', 'BING', 'GEOCODEFARM')")
+        Exec("TRUNCATE TABLE GeoCodeServer")
+        Exec("INSERT INTO GeoCodeServer (Server, Proportion, Activate, SortOrder, ServerBackup) VALUES ('DB05', 2, 1, 1, 'DB10, GOOGLE'), " &
+             "('DB10', 0, 0, 2, ''), ('DB15', 0, 0, 3, ''), ('DB20', 0, 0, 4, ''), ('DB25', 0, 0, 5, ''), ('GOOGLE', 1, 1, 6, 'DB25'), " &
+             "('YAHOO', 1, 1, 7, 'GOOGLE'), ('BING', 1, 1, 8, 'GOOGLE'), ('GEOCODEFARM', 1, 1, 9, 'GOOGLE')")
     End Sub
 
     ''' <summary>
@@ -83,22 +84,20 @@ Public Module TestDb
     ''' </summary>
     Public Function StartMainWindow() As smsParser.mdiForm
         Dim mdi As smsParser.mdiForm = smsParser.My.MyProject.Forms.mdiForm
-        Using timer As New Timer With {.Interval = 50}
-            AddHandler timer.Tick, Sub()
-                                       For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-                                           If TypeOf f Is smsParser.frmConnectionString Then
-                                               CType(f, smsParser.frmConnectionString).txtConnectionString.Text = ConnectionString
-                                               CType(f, smsParser.frmConnectionString).btnProceed.PerformClick()
-                                           ElseIf TypeOf f Is smsParser.frmSMSParserSettings Then
-                                               CType(f, smsParser.frmSMSParserSettings).txtLocalDBConnectionString.Text = ConnectionString
-                                               CType(f, smsParser.frmSMSParserSettings).btnProceed.PerformClick()
-                                           End If
-                                       Next
-                                   End Sub
-            timer.Start()
-            mdi.Show()
-            Pump(Function() mdi.MdiChildren.OfType(Of smsParser.frmTransport)().Any())
-        End Using
+        Answering(Sub() mdi.Show(),
+                  Sub(f)
+                      If TypeOf f Is smsParser.frmConnectionString Then
+                          CType(f, smsParser.frmConnectionString).txtConnectionString.Text = ConnectionString
+                          CType(f, smsParser.frmConnectionString).btnProceed.PerformClick()
+                      ElseIf TypeOf f Is smsParser.frmSMSParserSettings Then
+                          CType(f, smsParser.frmSMSParserSettings).txtLocalDBConnectionString.Text = ConnectionString
+                          CType(f, smsParser.frmSMSParserSettings).btnProceed.PerformClick()
+                      End If
+                  End Sub)
+        Pump(Function() mdi.MdiChildren.OfType(Of smsParser.frmTransport)().Any())
+        Dim frm As smsParser.frmTransport = mdi.MdiChildren.OfType(Of smsParser.frmTransport)().First()
+        frm.Timer1.Stop()
+        frm.Timer2.Stop()
         Return mdi
     End Function
 
@@ -108,8 +107,6 @@ Public Module TestDb
     ''' </summary>
     Public Function OpenTransporter() As smsParser.frmTransport
         Dim frm As smsParser.frmTransport = StartMainWindow().MdiChildren.OfType(Of smsParser.frmTransport)().First()
-        frm.Timer1.Stop()
-        frm.Timer2.Stop()
         frm.chkDontUseInternet.Checked = False
         frm.chkDisableGoogleGeocode.Checked = False
         frm.chkYesUseNominatim.Checked = True
@@ -170,26 +167,43 @@ Public Module TestDb
     End Sub
 
     ''' <summary>
-    ''' Runs action, which opens a modal form of type T; while it is open, look is given the form,
-    ''' and the form is then closed. Returns whether the form was seen.
+    ''' Runs action; while it runs (a modal form's loop included), answer is given each open form every
+    ''' 50 ms. A failure in answer is thrown when action returns.
     ''' </summary>
-    Public Function WhileOpen(Of T As Form)(ByVal action As Action, ByVal look As Action(Of T)) As Boolean
-        Dim seen As Boolean = False
-        Using timer As New Timer With {.Interval = 100}
+    Public Sub Answering(ByVal action As Action, ByVal answer As Action(Of Form))
+        Dim failure As Exception = Nothing
+        Using timer As New Timer With {.Interval = 50}
             AddHandler timer.Tick, Sub()
-                                       Dim open = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                       If open Is Nothing OrElse seen Then Exit Sub
-                                       seen = True
-                                       timer.Stop()
-                                       Try
-                                           look(open)
-                                       Finally
-                                           If Not open.IsDisposed Then open.Close()
-                                       End Try
+                                       For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                                           Try
+                                               answer(f)
+                                           Catch ex As Exception
+                                               If failure Is Nothing Then failure = ex
+                                               If Not f.IsDisposed AndAlso f.Modal Then f.Close()
+                                           End Try
+                                       Next
                                    End Sub
             timer.Start()
             action()
         End Using
+        If failure IsNot Nothing Then Throw failure
+    End Sub
+
+    ''' <summary>
+    ''' Runs action, which opens a modal form of type T; look is given the form, which is then
+    ''' closed. Returns whether the form was seen.
+    ''' </summary>
+    Public Function WhileOpen(Of T As Form)(ByVal action As Action, ByVal look As Action(Of T)) As Boolean
+        Dim seen As Boolean = False
+        Answering(action, Sub(f)
+                              If seen OrElse Not TypeOf f Is T Then Exit Sub
+                              seen = True
+                              Try
+                                  look(CType(f, T))
+                              Finally
+                                  If Not f.IsDisposed Then f.Close()
+                              End Try
+                          End Sub)
         Return seen
     End Function
 
@@ -199,16 +213,11 @@ Public Module TestDb
     ''' </summary>
     Public Function AnsweringMessageBoxes(ByVal action As Action) As List(Of String)
         Dim texts As New List(Of String)
-        Using timer As New Timer With {.Interval = 100}
-            AddHandler timer.Tick, Sub()
-                                       For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name.Contains("MessageBox")).ToList()
-                                           texts.Add(CStr(GetField(box, "msgbox_text")))
-                                           box.Close()
-                                       Next
-                                   End Sub
-            timer.Start()
-            action()
-        End Using
+        Answering(action, Sub(f)
+                              If Not f.GetType().Name.Contains("MessageBox") Then Exit Sub
+                              texts.Add(CStr(GetField(f, "msgbox_text")))
+                              f.Close()
+                          End Sub)
         Return texts
     End Function
 End Module
