@@ -33,6 +33,8 @@ for _ in $(seq 60); do
     [ "$(cat "$state/sqlserver.log" "$state/geocoder.log" 2>/dev/null | grep -c listening)" = 2 ] && break
     sleep 0.5
 done
-# Mono trusts the geocoder's authority for the runs that set XDG_CONFIG_HOME=$state/xdg alone.
+# Mono trusts the geocoder's authority, made anew at each start, for the runs that set
+# XDG_CONFIG_HOME=$state/xdg alone.
+rm -rf "$state/xdg"
 XDG_CONFIG_HOME="$state/xdg" cert-sync --quiet --user "$state/ca.crt"
 echo "stand-ins started; logs and pids in $state"

@@ -35,10 +35,13 @@ Public Module TestDb
     End Function
 
     ''' <summary>
-    ''' Empties what the jobs write, puts back the geocoder list that the database ships with and
-    ''' points the program at the database.
+    ''' Closes the forms that an earlier test left open, empties what the jobs write, puts back the
+    ''' geocoder list that the database ships with and points the program at the database.
     ''' </summary>
     Public Sub Reset()
+        For Each f In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+            f.Close()
+        Next
         smsParser.Module1.ConnectionStringMSQL = ConnectionString
         smsParser.Module1.ConnectionStringLocalDB = ConnectionString
         For Each table In {"Messages", "GPS", "CARS", "libStreet", "libBarangay", "libCity", "GeoCodeTransaction", "GoogleGeocodeRequest", "mapPlaceName"}
