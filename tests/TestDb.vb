@@ -11,25 +11,24 @@ Public Module TestDb
     Public Const ConnectionString As String = "Server=127.0.0.1;Database=GPS;User Id=gps;Password=gps"
 
     Public Sub Exec(ByVal sql As String, ParamArray values() As Object)
-        Using cn As New SqlConnection(ConnectionString)
-            Using cmd As New SqlCommand(sql, cn)
-                For i As Integer = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                cn.Open()
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
+        Run(sql, values, Function(cmd) cmd.ExecuteNonQuery())
     End Sub
 
     Public Function Scalar(ByVal sql As String, ParamArray values() As Object) As Object
+        Return Run(sql, values, Function(cmd) cmd.ExecuteScalar())
+    End Function
+
+    ''' <summary>
+    ''' Runs sql with values as @p0, @p1 ... on the test database.
+    ''' </summary>
+    Private Function Run(ByVal sql As String, ByVal values() As Object, ByVal execute As Func(Of SqlCommand, Object)) As Object
         Using cn As New SqlConnection(ConnectionString)
             Using cmd As New SqlCommand(sql, cn)
                 For i As Integer = 0 To values.Length - 1
                     cmd.Parameters.AddWithValue("@p" & i, values(i))
                 Next
                 cn.Open()
-                Return cmd.ExecuteScalar()
+                Return execute(cmd)
             End Using
         End Using
     End Function
