@@ -79,7 +79,7 @@ Public Class frmAddNewGeoCodeServer
                     ' ServerBackup holds the comma-separated list that ParseListbox writes, so an
                     ' item is checked when its name appears in that text. The match is case
                     ' sensitive, as the server label says.
-                    If dgRow.Cells("ServerBackup").Value.ToString.Contains(dr("Server").ToString) Then clbBackupServer.SetItemChecked(clbBackupServer.Items.Count - 1, True)
+                    If Convert.ToString(dgRow.Cells("ServerBackup").Value).Contains(dr("Server").ToString) Then clbBackupServer.SetItemChecked(clbBackupServer.Items.Count - 1, True)
                 End While
             End Using
         Catch ex As Exception
@@ -120,6 +120,6 @@ Public Class frmAddNewGeoCodeServer
         ' Add any initialization after the InitializeComponent() call.
         dgRow = _dgrow
         ' An empty id cell marks a new entry; intID stays 0 and Save inserts instead of updating.
-        intID = IIf(dgRow.Cells("id").Value.ToString = "", 0, dgRow.Cells("id").Value)
+        intID = IIf(Convert.ToString(dgRow.Cells("id").Value) = "", 0, dgRow.Cells("id").Value)
     End Sub
 End Class

@@ -290,7 +290,7 @@ Partial Public Class frmTransport
                 AttemptsData(5) = QFunctions.GetScalar(strBuffBarangayMSQL, ConnectionStringMSQL)
 
                 If AttemptsData(5) = "" Then
-                    intReturnID2 = CreateCommand_SProc_libPlaces(ConnectionStringMSQL, PlaceAdmin, "Barangay", "Google")
+                    AttemptsData(5) = CreateCommand_SProc_libPlaces(ConnectionStringMSQL, PlaceAdmin, "Barangay", "Google")
                 End If
 
                 strPlace = strPlace.Replace("'", "")

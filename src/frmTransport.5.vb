@@ -106,7 +106,7 @@ Partial Public Class frmTransport
                 If strWhole(1) = "" Then '' Create New Place here
                     Dim intLibraryRetValue As Integer
                     intLibraryRetValue = ModGPS.CreateCommand_SProc_libPlaces(ConnectionStringMSQL, strNewPlace, "Barangay", "Nominatim")
-                    Call UploadPlace2WebServer(intLibraryRetValue, strNewPlace, 1)
+                    Call UploadPlace2WebServer(intLibraryRetValue, strNewPlace, 2)
                     strWhole(1) = QFunctions.GetScalar(sqlCmd, ConnectionStringMSQL)
                 End If
 
@@ -224,7 +224,7 @@ Partial Public Class frmTransport
                 If strWhole(1) = "" Then '' Create New Place here
                     Dim intLibraryRetValue As Integer
                     intLibraryRetValue = ModGPS.CreateCommand_SProc_libPlaces(ConnectionStringMSQL, strNewPlace, "City", "Nominatim")
-                    Call UploadPlace2WebServer(intLibraryRetValue, strNewPlace, 1)
+                    Call UploadPlace2WebServer(intLibraryRetValue, strNewPlace, 3)
                     strWhole(1) = QFunctions.GetScalar(sqlCmd, ConnectionStringMSQL)
                 End If
 

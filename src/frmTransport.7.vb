@@ -464,7 +464,7 @@ Partial Public Class frmTransport
         Else
             intGeoCodeFarmCounter = 0
         End If
-        obj_Object = GetScalar("  SELECT GeocodeCount FROM GEOCODETRANSACTION WHERE FORMAT(TransactionDate,'yyyy-MM-dd') = FORMAT(GETDATE(),'yyyy-MM-dd') AND Server = 'GEOCODEFARM'", ConnectionStringMSQL)
+        obj_Object = GetScalar("  SELECT GeocodeCount FROM GEOCODETRANSACTION WHERE FORMAT(TransactionDate,'yyyy-MM-dd') = FORMAT(GETDATE(),'yyyy-MM-dd') AND Server = 'BING'", ConnectionStringMSQL)
         If IsNumeric(obj_Object) Then
             intBingCounter = CInt(obj_Object)
         Else

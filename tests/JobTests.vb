@@ -10,6 +10,7 @@ Public Class JobTests
         Reset()
         smsParser.Module1.ConnectionStringMSQL = "Server=127.0.0.1,1;Database=GPS;User Id=gps;Password=gps"
         AddCar("ABC123", "+639171234567")
+        Exec("INSERT INTO GeoCodeTransaction (TransactionDate, GeocodeCount, Server) VALUES (GETDATE(), 5, 'GEOCODEFARM'), (GETDATE(), 2, 'BING')")
         Dim mdi = StartMainWindow()
         Assert.Equal(ConnectionString, smsParser.Module1.ConnectionStringMSQL)
         Assert.Equal(ConnectionString, smsParser.My.MySettings.Default.ConnectionString)
@@ -21,6 +22,8 @@ Public Class JobTests
         ' the Transporter's first queries ran on the connection string that the dialog set
         Assert.Equal("1", frm.lblDeviceCount.Text)
         Assert.Equal(3, frm.lbArray.Items.Count)
+        Assert.Equal("5", frm.lblGeoCodeFarmCounter.Text)
+        Assert.Equal("2", frm.lblBingCounter.Text)
         mdi.Close()
     End Sub
 
@@ -44,6 +47,7 @@ Public Class JobTests
         Assert.Equal(carID, CInt(Scalar("SELECT CarID FROM GPS WHERE ID = @p0", gpsID)))
         Assert.Equal(Scalar("SELECT id FROM libStreet WHERE Street = 'Ayala Avenue'"), Scalar("SELECT StreetID FROM GPS WHERE ID = @p0", gpsID))
         Assert.Equal(Scalar("SELECT id FROM libCity WHERE City = 'Makati'"), Scalar("SELECT CityID FROM GPS WHERE ID = @p0", gpsID))
+        Assert.Equal(Scalar("SELECT id FROM libBarangay WHERE Barangay = 'Bel-Air'"), Scalar("SELECT BarangayID FROM GPS WHERE ID = @p0", gpsID))
         Assert.Equal(1, CInt(Scalar("SELECT Parsed FROM Messages WHERE ID = @p0", messageID)))
         Assert.Equal(gpsID, CInt(Scalar("SELECT LastKnownID FROM CARS WHERE ID = @p0", carID)))
         Assert.Equal("Ayala Avenue", Scalar("SELECT LastKnownStreet FROM CARS WHERE ID = @p0", carID))
@@ -308,6 +312,18 @@ Public Class JobTests
             End Sub))
         Assert.Equal(12, CInt(Scalar("SELECT SortOrder FROM GeoCodeServer WHERE Server = 'BING'")))
         Assert.Equal("DB05, GOOGLE", Scalar("SELECT ServerBackup FROM GeoCodeServer WHERE Server = 'BING'"))
+
+        ' the dialog that the grid's new row opens starts empty, and its save adds the server
+        Using dialog As New smsParser.frmAddNewGeoCodeServer(grid.Rows(grid.NewRowIndex))
+            Assert.True(WhileOpen(Of smsParser.frmAddNewGeoCodeServer)(Sub() dialog.ShowDialog(frm),
+                Sub(f)
+                    Assert.Equal(9, f.clbBackupServer.Items.Count)
+                    Assert.Equal(0, f.clbBackupServer.CheckedItems.Count)
+                    f.txtGeoCodeServer.Text = "DB"
+                    f.btnSave.PerformClick()
+                End Sub))
+        End Using
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM GeoCodeServer WHERE Server = 'DB'")))
         mdi.Close()
     End Sub
 
