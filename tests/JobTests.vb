@@ -204,6 +204,12 @@ Public Class JobTests
         AddCar("CNT001", "+639170000008")
         Click(frm.lblDeviceCount)
         Assert.Equal("1", frm.lblDeviceCount.Text)
+        ' the rows-kept spinner bounds a grid
+        frm.nudRows.Value = 2
+        For i As Integer = 1 To 3
+            CallPrivate(frm, "AddRow2Grid", "10:0" & i & "|test|row " & i & "|" & i & "|2026121510000" & i, frm.dgErrorLogs)
+        Next
+        Assert.Equal(2, frm.dgErrorLogs.Rows.Count)
 
         ' the API key shows only for the right password
         frm.TabControl1.SelectedTab = frm.TabPage2
