@@ -37,10 +37,9 @@ Public Class TdsSession
                     Case &H10
                         If Not Login(msg) Then Exit Do
                     Case &H1
-                        Dim r As New BinaryReader(New MemoryStream(msg), Encoding.Unicode)
-                        SkipAllHeaders(r)
-                        Dim sql As String = Encoding.Unicode.GetString(msg, CInt(r.BaseStream.Position), msg.Length - CInt(r.BaseStream.Position))
-                        RunBatch(sql)
+                        ' the SQL text follows the ALL_HEADERS block, whose first four bytes give its length
+                        Dim headers As Integer = BitConverter.ToInt32(msg, 0)
+                        RunBatch(Encoding.Unicode.GetString(msg, headers, msg.Length - headers))
                     Case &H3
                         RunRpc(msg)
                     Case &H6
@@ -104,11 +103,6 @@ Public Class TdsSession
             If last Then Exit Do
         Loop
         stream.Flush()
-    End Sub
-
-    Private Shared Sub SkipAllHeaders(ByVal r As BinaryReader)
-        Dim total As Integer = r.ReadInt32()
-        r.BaseStream.Position = total
     End Sub
 #End Region
 
@@ -189,7 +183,7 @@ Public Class TdsSession
         Dim w As New TokenWriter
         Try
             Using cmd As New MySqlCommand(SqlTranslator.Translate(sql), db)
-                WriteResults(cmd, w, &HFD, False)
+                WriteResults(cmd, w, False)
             End Using
         Catch ex As MySqlException
             w.ErrorToken(ex.Number, 16, ex.Message)
@@ -202,7 +196,7 @@ Public Class TdsSession
     ''' Writes every result of the command: column metadata and rows, or a row count. Each result
     ''' ends with a DONE token (or DONEINPROC inside an RPC); the last one of a batch is final.
     ''' </summary>
-    Private Shared Sub WriteResults(ByVal cmd As MySqlCommand, ByVal w As TokenWriter, ByVal doneToken As Byte, ByVal inProc As Boolean)
+    Private Shared Sub WriteResults(ByVal cmd As MySqlCommand, ByVal w As TokenWriter, ByVal inProc As Boolean)
         Using reader = cmd.ExecuteReader()
             Do
                 Dim count As Long
@@ -226,10 +220,7 @@ Public Class TdsSession
                     count = Math.Max(reader.RecordsAffected, 0)
                 End If
                 Dim more As Boolean = reader.NextResult()
-                w.Byte1(doneToken)
-                w.Int16(DONE_COUNT Or If(more OrElse inProc, DONE_MORE, 0))
-                w.Int16(0)
-                w.Int64(count)
+                w.Done(DONE_COUNT Or If(more OrElse inProc, DONE_MORE, 0), count, CByte(If(inProc, &HFF, &HFD)))
                 If Not more Then Exit Do
             Loop
         End Using
@@ -237,7 +228,7 @@ Public Class TdsSession
 
     Private Sub RunRpc(ByVal msg As Byte())
         Dim r As New BinaryReader(New MemoryStream(msg), Encoding.Unicode)
-        SkipAllHeaders(r)
+        r.BaseStream.Position = r.ReadInt32() ' past the ALL_HEADERS block
         Dim nameLength As Integer = r.ReadUInt16()
         Dim procName As String
         If nameLength = &HFFFF Then
@@ -261,22 +252,16 @@ Public Class TdsSession
                     For i As Integer = 2 To names.Count - 1
                         cmd.Parameters.AddWithValue(names(i), If(values(i), DBNull.Value))
                     Next
-                    WriteResults(cmd, w, &HFF, True)
+                    WriteResults(cmd, w, True)
                 End Using
                 w.ReturnStatus(0)
             Else
                 w.ReturnStatus(CallFunction(procName, names, values))
             End If
-            w.Byte1(&HFE)
-            w.Int16(0)
-            w.Int16(0)
-            w.Int64(0)
+            w.Done(0, 0, &HFE)
         Catch ex As MySqlException
             w.ErrorToken(ex.Number, 16, ex.Message)
-            w.Byte1(&HFE)
-            w.Int16(DONE_ERROR)
-            w.Int16(0)
-            w.Int64(0)
+            w.Done(DONE_ERROR, 0, &HFE)
         End Try
         Send(w)
     End Sub
@@ -346,9 +331,6 @@ Public Class TokenWriter
     Public Sub Int16(ByVal v As Integer)
         bw.Write(CUShort(v And &HFFFF))
     End Sub
-    Public Sub Int64(ByVal v As Long)
-        bw.Write(v)
-    End Sub
     Public Sub BigEndian16(ByVal v As Integer)
         bw.Write(CByte((v >> 8) And &HFF))
         bw.Write(CByte(v And &HFF))
@@ -364,8 +346,11 @@ Public Class TokenWriter
         BVarChar(newValue)
         BVarChar(oldValue)
     End Sub
-    Public Sub Done(ByVal status As Integer, ByVal count As Long)
-        bw.Write(CByte(&HFD))
+    ''' <summary>
+    ''' DONE (0xFD), DONEPROC (0xFE) or DONEINPROC (0xFF).
+    ''' </summary>
+    Public Sub Done(ByVal status As Integer, ByVal count As Long, Optional ByVal token As Byte = &HFD)
+        bw.Write(token)
         Int16(status)
         Int16(0)
         bw.Write(count)
