@@ -1,7 +1,6 @@
 ' Part of the SQL Server stand-in: reads one RPC parameter (TYPE_INFO and value) of the types that
-' SqlClient sends for the program's parameters.
+' SqlClient sends for the program's parameters: integers, floats and strings.
 Imports System.IO
-Imports System.Numerics
 Imports System.Text
 
 Public Module ParamReader
@@ -17,10 +16,6 @@ Public Module ParamReader
                     Case 4 : Return r.ReadInt32()
                     Case Else : Return r.ReadInt64()
                 End Select
-            Case &H68 ' BITN
-                r.ReadByte()
-                If r.ReadByte() = 0 Then Return Nothing
-                Return r.ReadByte() <> 0
             Case &H6D ' FLTN
                 r.ReadByte()
                 Select Case r.ReadByte()
@@ -28,40 +23,12 @@ Public Module ParamReader
                     Case 4 : Return CDbl(r.ReadSingle())
                     Case Else : Return r.ReadDouble()
                 End Select
-            Case &H6A, &H6C ' DECIMALN, NUMERICN
-                r.ReadByte()
-                r.ReadByte()
-                Dim scale As Integer = r.ReadByte()
-                Dim length As Integer = r.ReadByte()
-                If length = 0 Then Return Nothing
-                Dim positive As Boolean = r.ReadByte() = 1
-                Dim magnitude As Byte() = r.ReadBytes(length - 1)
-                Dim unsigned(magnitude.Length) As Byte
-                Array.Copy(magnitude, unsigned, magnitude.Length)
-                Dim d As Decimal = CDec(New BigInteger(unsigned).ToString()) / CDec(Math.Pow(10, scale))
-                Return If(positive, d, -d)
-            Case &H6F ' DATETIMN
-                r.ReadByte()
-                Select Case r.ReadByte()
-                    Case 0 : Return Nothing
-                    Case 4 : Return New Date(1900, 1, 1).AddDays(r.ReadUInt16()).AddMinutes(r.ReadUInt16())
-                    Case Else
-                        Dim days As Integer = r.ReadInt32()
-                        Return New Date(1900, 1, 1).AddDays(days).AddMilliseconds(Math.Round(r.ReadUInt32() / 0.3))
-                End Select
-            Case &HE7, &HEF, &HA7, &HAF ' NVARCHAR, NCHAR, VARCHAR, CHAR
+            Case &HE7 ' NVARCHAR
                 Dim maxLength As Integer = r.ReadUInt16()
                 r.ReadBytes(5) ' collation
                 Dim data As Byte() = If(maxLength = &HFFFF, ReadPlp(r), ReadShortLength(r))
                 If data Is Nothing Then Return Nothing
-                Return If(type = &HE7 OrElse type = &HEF, Encoding.Unicode.GetString(data), Encoding.Latin1.GetString(data))
-            Case &H63, &H23 ' NTEXT, TEXT
-                r.ReadInt32()
-                r.ReadBytes(5)
-                Dim length As Integer = r.ReadInt32()
-                If length = -1 Then Return Nothing
-                Dim data As Byte() = r.ReadBytes(length)
-                Return If(type = &H63, Encoding.Unicode.GetString(data), Encoding.Latin1.GetString(data))
+                Return Encoding.Unicode.GetString(data)
             Case Else
                 Throw New NotSupportedException("Parameter type 0x" & type.ToString("X2") & " is not carried by this stand-in.")
         End Select
