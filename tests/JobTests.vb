@@ -355,9 +355,10 @@ Public Class JobTests
         Reset()
         Dim frm = OpenTransporter()
         SetField(frm, "dteTimeStarted", Now.AddHours(-2).AddMinutes(-3).AddSeconds(-30))
+        Dim before As String = Now.ToLongTimeString
         CallPrivate(frm, "Timer2_Tick", frm.Timer2, EventArgs.Empty)
         Assert.Equal(" 2h 3m", frm.Text)
-        Assert.Equal(Now.ToLongTimeString, frm.lblTime.Text)
+        Assert.Contains(frm.lblTime.Text, {before, Now.ToLongTimeString})
         frm.MdiParent.Close()
     End Sub
 End Class
