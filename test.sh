@@ -19,5 +19,6 @@ if [ -z "${DISPLAY:-}" ]; then
     xvfb=$!
     export DISPLAY=:97
 fi
+dotnet build "$top/tests/smsParser.Tests.vbproj"
 export http_proxy=http://127.0.0.1:8888 XDG_CONFIG_HOME="$STUBS_STATE/xdg" MONO_IOMAP=all
-dotnet test "$top/tests/smsParser.Tests.vbproj"
+dotnet test --no-build "$top/tests/smsParser.Tests.vbproj"
