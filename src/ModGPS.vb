@@ -31,7 +31,8 @@ Module ModGPS
             ' asks for raw text.
             Return (strPlaceArray)
         Else
-            If Response <> "0" Then
+            ' A reply without a name element, such as an empty result, leaves slot 0 at "0".
+            If Response <> "0" And InStr(Response, "<name>") > 0 Then
                 ' Only the first name element is read. For "<name>Main St</name>" the start is
                 ' 1+6=7 and the length is 14-7=7.
                 strStreet = Mid(Response, InStr(Response, "<name>") + 6, InStr(Response, "</name>") - (InStr(Response, "<name>") + 6))
@@ -41,8 +42,8 @@ Module ModGPS
             strGeoNameServer = "http://api.geonames.org/findNearbyPlaceName?lat=" & strLat + "&lng=" + strLon + "&username=YOUR_GEONAMES_USERNAME"
             Response = GetPageAsString(New System.Uri(strGeoNameServer))
 
-            ' A response carrying the timeout message leaves slot 1 at "0".
-            If (Response <> "0") And (InStr(Response, "ERROR: canceling statement due to statement timeout") < 1) Then
+            ' A response carrying the timeout message, or no name element, leaves slot 1 at "0".
+            If (Response <> "0") And (InStr(Response, "ERROR: canceling statement due to statement timeout") < 1) And (InStr(Response, "<name>") > 0) Then
                 strBrgy = Mid(Response, InStr(Response, "<name>") + 6, InStr(Response, "</name>") - (InStr(Response, "<name>") + 6))
                 strPlaceArray(1) = strBrgy
                 '<?xml version="1.0" encoding="UTF-8" standalone="no"?>
@@ -110,14 +111,15 @@ Module ModGPS
         strPlaceArray(7) = "0"
 
         If Response <> "0" Then
-            ' The offsets 7, 8, 14 and 6 are the lengths of the opening tags being skipped.
-            If Mid(Response, InStr(Response, "<Found>") + 7, InStr(Response, "</Found>") - (InStr(Response, "<Found>") + 7)) <> "0" Then
+            ' The offsets 7, 8, 14 and 6 are the lengths of the opening tags being skipped. A reply
+            ' without a Found element counts as an error, and a missing part as an empty one.
+            If InStr(Response, "<Found>") > 0 AndAlso Mid(Response, InStr(Response, "<Found>") + 7, InStr(Response, "</Found>") - (InStr(Response, "<Found>") + 7)) <> "0" Then
                 '<street>street name</street>
-                strStreet = Mid(Response, InStr(Response, "<street>") + 8, InStr(Response, "</street>") - (InStr(Response, "<street>") + 8))
+                strStreet = If(InStr(Response, "<street>") > 0, Mid(Response, InStr(Response, "<street>") + 8, InStr(Response, "</street>") - (InStr(Response, "<street>") + 8)), "")
                 '<neighborhood>neighborhood name</neighborhood>
-                strBrgy = Mid(Response, InStr(Response, "<neighborhood>") + 14, InStr(Response, "</neighborhood>") - (InStr(Response, "<neighborhood>") + 14))
+                strBrgy = If(InStr(Response, "<neighborhood>") > 0, Mid(Response, InStr(Response, "<neighborhood>") + 14, InStr(Response, "</neighborhood>") - (InStr(Response, "<neighborhood>") + 14)), "")
                 '<city>city name</city>
-                strCity = Mid(Response, InStr(Response, "<city>") + 6, InStr(Response, "</city>") - (InStr(Response, "<city>") + 6))
+                strCity = If(InStr(Response, "<city>") > 0, Mid(Response, InStr(Response, "<city>") + 6, InStr(Response, "</city>") - (InStr(Response, "<city>") + 6)), "")
                 strPlaceArray(0) = strStreet
                 strPlaceArray(1) = strBrgy
                 strPlaceArray(2) = strCity

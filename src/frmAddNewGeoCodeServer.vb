@@ -30,8 +30,8 @@ Public Class frmAddNewGeoCodeServer
     End Sub
 
     Private Sub txtGeoCodeServer_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtGeoCodeServer.TextChanged
-        ' Save stays disabled until the server name has non-blank text.
-        If txtGeoCodeServer.Text.Trim.Length > 0 And nudProportion.Text.Trim.Length > 0 Then btnSave.Enabled = True
+        ' Save is enabled only while the server name has non-blank text.
+        btnSave.Enabled = txtGeoCodeServer.Text.Trim.Length > 0 And nudProportion.Text.Trim.Length > 0
     End Sub
 
     Private Sub AddNewRecord()
@@ -39,9 +39,9 @@ Public Class frmAddNewGeoCodeServer
         ' Activate is stored as 1 or 0.
         Dim intActivate As Integer = IIf(chkActivate.Checked, 1, 0)
 
-        Dim sql As String = " INSERT INTO  GeoCodeServer (Server,Proportion,Activate,SortOrder)"
+        Dim sql As String = " INSERT INTO  GeoCodeServer (Server,Proportion,Activate,SortOrder,ServerBackup)"
         ' Doubling single quotes keeps the name inside one SQL string literal.
-        sql &= " VALUES ('" & txtGeoCodeServer.Text.Replace("'", "''") & "'," & nudProportion.Value.ToString & "," & intActivate.ToString & "," & nudSortOrder.Value.ToString & ") "
+        sql &= " VALUES ('" & txtGeoCodeServer.Text.Replace("'", "''") & "'," & nudProportion.Value.ToString & "," & intActivate.ToString & "," & nudSortOrder.Value.ToString & ",'" & ParseListbox().Replace("'", "''") & "') "
 
         QFunctions.CreateCommand(sql, ConnectionStringMSQL)
 
@@ -92,9 +92,10 @@ Public Class frmAddNewGeoCodeServer
         If intID = 0 Then Exit Sub
 
         txtGeoCodeServer.Text = dgRow.Cells("Server").Value.ToString
-        nudProportion.Value = dgRow.Cells("Proportion").Value
+        ' A number cleared in the grid reads as 0.
+        nudProportion.Value = Val(Convert.ToString(dgRow.Cells("Proportion").Value))
         chkActivate.Checked = dgRow.Cells("Activate").Value
-        nudSortOrder.Value = dgRow.Cells("SortOrder").Value
+        nudSortOrder.Value = Val(Convert.ToString(dgRow.Cells("SortOrder").Value))
 
     End Sub
 

@@ -59,9 +59,9 @@ Public Class frmGeoCodeServerManager
 
                 strSQL = " UPDATE GeoCodeServer SET "
                 strSQL = strSQL & " Activate = " & ActivateData.ToString
-                ' Proportion and SortOrder are added without quotes, so they must hold numbers.
-                strSQL = strSQL & " ,Proportion = " & dgGeoCodeServer.CurrentRow.Cells("Proportion").Value.ToString
-                strSQL = strSQL & " ,SortOrder = " & dgGeoCodeServer.CurrentRow.Cells("SortOrder").Value.ToString
+                ' Proportion and SortOrder are added without quotes as numbers; a cleared cell gives 0.
+                strSQL = strSQL & " ,Proportion = " & Val(dgGeoCodeServer.CurrentRow.Cells("Proportion").Value.ToString)
+                strSQL = strSQL & " ,SortOrder = " & Val(dgGeoCodeServer.CurrentRow.Cells("SortOrder").Value.ToString)
                 ' Single quotes are doubled so the value stays one SQL literal. For example, a'b
                 ' becomes a''b.
                 strSQL = strSQL & " ,ServerBackup = '" & Replace(dgGeoCodeServer.CurrentRow.Cells("ServerBackup").Value.ToString, "'", "''") & "' "

@@ -14,8 +14,10 @@ Public Class frmSearchGoogleGeocode
 
     Private Sub frmSearchGoogleGeocode_Load(sender As Object, e As EventArgs) Handles Me.Load
 
-        ' Fills the box once on load with the service reply, re-indented.
-        txtGoogleGeocode.Text = xmlRead(GetPlaceByGoogle(STRLat, STRLon))
+        ' Fills the box once on load with the service reply, re-indented. The quota message gives
+        ' Nothing and a failed fetch "0"; neither is XML, so the box then stays empty.
+        Dim strReply As String = GetPlaceByGoogle(STRLat, STRLon)
+        If strReply <> "" And strReply <> "0" Then txtGoogleGeocode.Text = xmlRead(strReply)
 
     End Sub
 
@@ -89,7 +91,9 @@ Public Class frmSearchGoogleGeocode
                     strCityCheck = Mid(strCityCheck, 1, InStr(strCityCheck, "</long") - 1)
                     strCity &= ", " & strCityCheck
                 End If
-                Dim strFormatted As String = Mid(strResult, InStr(strResult, "formatted_address"))
+                ' An error reply has no formatted address and leaves the text empty.
+                Dim strFormatted As String = ""
+                If InStr(strResult, "formatted_address") > 0 Then strFormatted = Mid(strResult, InStr(strResult, "formatted_address"))
                 strFormatted = Mid(strFormatted, 1, InStr(strFormatted, ">locality<") + 9)
                 strFormatted = Mid(strFormatted, InStrRev(strFormatted, "<long_name>") + 11)
                 ' Guards the last cut, because an empty string gives InStr 0 and Mid with length
@@ -137,6 +141,8 @@ NoStringResult:
                     Select Case reader.NodeType
                         Case XmlNodeType.Element
                             writer.WriteStartElement(reader.Name)
+                            ' An empty element such as <tag/> has no end node to close it.
+                            If reader.IsEmptyElement Then writer.WriteFullEndElement()
                         Case XmlNodeType.Text
                             writer.WriteString(reader.Value)
                         ' The declaration is dropped on purpose, since StringBuilder output is

@@ -12,7 +12,9 @@ Public Class frmSearchNominatimGeocode
     Private Sub frmSearchNominatimGeocode_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         GetPlaceByNominatimBarangay(STRLat, STRLon)
-        txtNominatimGeocode.Text = xmlRead(GetPlaceByNominatimBarangay(STRLat, STRLon))
+        ' A failed fetch gives "0", which is not XML, so the box then stays empty.
+        Dim strReply As String = GetPlaceByNominatimBarangay(STRLat, STRLon)
+        If strReply <> "0" Then txtNominatimGeocode.Text = xmlRead(strReply)
 
     End Sub
     ''' <summary>
@@ -65,6 +67,8 @@ Public Class frmSearchNominatimGeocode
 
                         Case XmlNodeType.Element
                             writer.WriteStartElement(reader.Name)
+                            ' An empty element such as <tag/> has no end node to close it.
+                            If reader.IsEmptyElement Then writer.WriteFullEndElement()
 
                         Case XmlNodeType.Text
                             writer.WriteString(reader.Value)

@@ -345,6 +345,32 @@ Partial Public Class frmTransport
         '' create a new row on the GPS table, this wil operate like a transaction log
 
         Try
+            ' Both branches below store the source: a null one gives 999, and a non-null name
+            ' not listed below leaves the default of 0.
+            If strCurrentPlaces(3) Is Nothing Then strParsedSource = 999
+            Dim strGeoSource As String = If(strCurrentPlaces(3) Is Nothing, "", strCurrentPlaces(3).ToString.ToUpper)
+            Select Case strGeoSource
+                Case "GOOGLE"
+                    strParsedSource = 4
+                Case "NOMINATIMSTREET"
+                    strParsedSource = 45
+                Case "NOMINATIMBARANGAY"
+                    strParsedSource = 47
+                Case "NOMINATIMSTREETBARANGAY"
+                    strParsedSource = 49
+                Case "NOMINATIMCITY"
+                    strParsedSource = 50
+                Case "DB05"
+                    strParsedSource = 5
+                Case "DB10"
+                    strParsedSource = 10
+                Case "DB15"
+                    strParsedSource = 15
+                Case "DB20"
+                    strParsedSource = 20
+                Case "DB25"
+                    strParsedSource = 25
+            End Select
             '' if message is a new message
             If IsDBNull(_lrd("MessageID")) Then
                 ' A counter of 0 or 1 inserts a new GPS row. A higher counter only moves the GPS
@@ -377,32 +403,6 @@ Partial Public Class frmTransport
                         If strCurrentPlaces(7) = "" Then
                             strCurrentPlaces(7) = 0
                         End If
-                        ' A null source gives 999. A non-null name not listed below leaves the
-                        ' default of 0.
-                        If strCurrentPlaces(3) Is Nothing Then strParsedSource = 999
-                        Dim strGeoSource As String = If(strCurrentPlaces(3) Is Nothing, "", strCurrentPlaces(3).ToString.ToUpper)
-                        Select Case strGeoSource
-                            Case "GOOGLE"
-                                strParsedSource = 4
-                            Case "NOMINATIMSTREET"
-                                strParsedSource = 45
-                            Case "NOMINATIMBARANGAY"
-                                strParsedSource = 47
-                            Case "NOMINATIMSTREETBARANGAY"
-                                strParsedSource = 49
-                            Case "NOMINATIMCITY"
-                                strParsedSource = 50
-                            Case "DB05"
-                                strParsedSource = 5
-                            Case "DB10"
-                                strParsedSource = 10
-                            Case "DB15"
-                                strParsedSource = 15
-                            Case "DB20"
-                                strParsedSource = 20
-                            Case "DB25"
-                                strParsedSource = 25
-                        End Select
 
                     End If
                     intGPSGeneratedRowID = CInt(CreateCommand_SProc_New_gps_row(ConnectionStringMSQL, _lrd("CarID").ToString, strPhoneNumber, _strGPSTime.Trim,

@@ -243,8 +243,8 @@ Partial Public Class frmTransport
                 logIsBlank = True
             End If
             'Street
-            If _strPlaces(0).ToString.ToUpper.Contains("UNNAMED") Or _strPlaces(0).ToString.Length = 0 Then
-                ' A street is looked up when it is empty or contains UNNAMED in any case.
+            If If(_strPlaces(0), "").ToUpper.Contains("UNNAMED") Or If(_strPlaces(0), "").Length = 0 Then
+                ' A street is looked up when it is missing, empty or contains UNNAMED in any case.
                 ReDim strPlace(1)
                 ' The Nominatim XML is fetched at most once per call and reused by the barangay
                 ' and city steps.
@@ -259,8 +259,8 @@ Partial Public Class frmTransport
             End If
 
             'Barangay
-            If _strPlaces(1).ToString.Length = 0 Then
-                ' A barangay is looked up only when it is empty.
+            If If(_strPlaces(1), "").Length = 0 Then
+                ' A barangay is looked up only when it is missing or empty.
                 ReDim strPlace(1)
                 If strNominatimXML = "" Then
                     strNominatimXML = GetNominatimXML(_strLat, _strLon)
@@ -274,7 +274,7 @@ Partial Public Class frmTransport
                 End If
             End If
             'City
-            If _strPlaces(2).ToUpper = "MANILA" Or _strPlaces(2).ToUpper = "GOOGLE ERROR" _
+            If If(_strPlaces(2), "").ToUpper = "MANILA" Or If(_strPlaces(2), "").ToUpper = "GOOGLE ERROR" _
                 Or logIsBlank = True Then
                 ' A city is replaced when it reads MANILA or GOOGLE ERROR in any case, or when the
                 ' input was blank.
@@ -467,32 +467,32 @@ Partial Public Class frmTransport
 
             ' Missing text parts become blank, and missing IDs and distance become "0". The array
             ' needs at least 8 elements, or an index error is logged and no update happens.
-            If IsNothing(strCurrentPlaces(1)) Then
-                strCurrentPlaces(1) = ""
+            If IsNothing(_strCurrentPlaces(1)) Then
+                _strCurrentPlaces(1) = ""
             End If
 
-            If IsNothing(strCurrentPlaces(2)) Then
-                strCurrentPlaces(2) = ""
+            If IsNothing(_strCurrentPlaces(2)) Then
+                _strCurrentPlaces(2) = ""
             End If
 
-            If IsNothing(strCurrentPlaces(3)) Then
-                strCurrentPlaces(3) = ""
+            If IsNothing(_strCurrentPlaces(3)) Then
+                _strCurrentPlaces(3) = ""
             End If
 
-            If IsNothing(strCurrentPlaces(4)) Then
-                strCurrentPlaces(4) = "0"
+            If IsNothing(_strCurrentPlaces(4)) Then
+                _strCurrentPlaces(4) = "0"
             End If
 
-            If IsNothing(strCurrentPlaces(5)) Then
-                strCurrentPlaces(5) = "0"
+            If IsNothing(_strCurrentPlaces(5)) Then
+                _strCurrentPlaces(5) = "0"
             End If
 
-            If IsNothing(strCurrentPlaces(6)) Then
-                strCurrentPlaces(6) = "0"
+            If IsNothing(_strCurrentPlaces(6)) Then
+                _strCurrentPlaces(6) = "0"
             End If
 
-            If IsNothing(strCurrentPlaces(7)) Then
-                strCurrentPlaces(7) = "0"
+            If IsNothing(_strCurrentPlaces(7)) Then
+                _strCurrentPlaces(7) = "0"
             End If
 
             strSQL = " UPDATE [Cars] SET LastKnownLatLonDate = @GPSTime "

@@ -428,7 +428,7 @@ Jump2End:
 
             ListReturn(1) = QFunctions.GetScalar(strSQL, ConnectionStringMSQL)
 
-            If ListReturn(1) = "" Then
+            If ListReturn(1) = "" And strBodyMessage2.Length > 0 Then
                 intReturnID = CreateCommand_SProc_libPlaces(ConnectionStringMSQL, strBodyMessage2, "Street", "Nominatim")
 
                 UploadPlace2WebServer(intReturnID, strBodyMessage2, 1)

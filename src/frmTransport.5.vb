@@ -103,7 +103,7 @@ Partial Public Class frmTransport
                 sqlCmd &= " ORDER BY ISNULL(BarangayID,32767)"
                 strWhole(1) = QFunctions.GetScalar(sqlCmd, ConnectionStringMSQL)
 
-                If strWhole(1) = "" Then '' Create New Place here
+                If strWhole(1) = "" And strNewPlace.Length > 0 Then '' Create New Place here
                     Dim intLibraryRetValue As Integer
                     intLibraryRetValue = ModGPS.CreateCommand_SProc_libPlaces(ConnectionStringMSQL, strNewPlace, "Barangay", "Nominatim")
                     Call UploadPlace2WebServer(intLibraryRetValue, strNewPlace, 2)
@@ -214,7 +214,7 @@ Partial Public Class frmTransport
                 sqlCmd = " SELECT * FROM ("
                 sqlCmd &= "      SELECT TOP 1 CityID = B.id FROM mapPlaceName A"
                 sqlCmd &= " RIGHT OUTER JOIN libCity B ON B.City = A.CorrectPlaceName "
-                sqlCmd &= " WHERE  A.PlaceType = 2 AND A.WrongPlaceName = '" & strNewPlace & "' OR B.City = '" & strNewPlace & "'"
+                sqlCmd &= " WHERE  A.PlaceType = 3 AND A.WrongPlaceName = '" & strNewPlace & "' OR B.City = '" & strNewPlace & "'"
                 sqlCmd &= "  UNION"
                 sqlCmd &= " SELECT id FROM libCity WHERE City = '" & strNewPlace & "' "
                 sqlCmd &= " ) AS TMP"
@@ -316,9 +316,12 @@ Partial Public Class frmTransport
                     strFormattedAddress = Mid(strPhrase, 1, InStrRev(strPhrase, "</formatted_address>") - 1)
                     strFormattedAddress = Mid(strFormattedAddress, InStrRev(strFormattedAddress, "<formatted_address>") + 19)
                     strAddress = Split(strFormattedAddress, ",")
-                    strStreet = strAddress(0).TrimStart
-                    strBarangay = strAddress(1).TrimStart
-                    strCity = strAddress(2).TrimStart
+                    ' A shorter address is read from its tags below.
+                    If strAddress.Length >= 3 Then
+                        strStreet = strAddress(0).TrimStart
+                        strBarangay = strAddress(1).TrimStart
+                        strCity = strAddress(2).TrimStart
+                    End If
 
                 End If
                 Dim varResult(1) As String
@@ -349,7 +352,8 @@ Partial Public Class frmTransport
                     If xmlDoc.Contains("admin_2") Then
                         '<type>administrative_area_level_2</type> 
                         'The County is included in here
-                        strCity = Mid(xmlDoc, InStr(xmlDoc, "admin_2"))
+                        strCity = Mid(xmlDoc, InStr(xmlDoc, "admin_2") + 8)
+                        strCity = Mid(strCity, 1, InStr(strCity, "</admin_2") - 1)
                     End If
                     If xmlDoc.Contains("locality") Then
                         strCity = Mid(xmlDoc, InStr(xmlDoc, "locality") + 9)
@@ -371,7 +375,7 @@ Partial Public Class frmTransport
                 GeoCodeFarmPlace(4) = QFunctions.GetScalar(strSqlCmd__, ConnectionStringMSQL)
                 If GeoCodeFarmPlace(4) = "" And strCity.Length > 0 Then
                     Dim intLibraryRetValue As Integer
-                    intLibraryRetValue = ModGPS.CreateCommand_SProc_libPlaces(ConnectionStringMSQL, strCity, "City", "Nominatim")
+                    intLibraryRetValue = ModGPS.CreateCommand_SProc_libPlaces(ConnectionStringMSQL, strCity, "City", "GeoCodeFarm")
                     GeoCodeFarmPlace(4) = QFunctions.GetScalar(strSqlCmd__, ConnectionStringMSQL)
                     Call UploadPlace2WebServer(intLibraryRetValue, strCity, 3)
                 End If
@@ -384,7 +388,7 @@ Partial Public Class frmTransport
                 strSqlCmd__ += " ) AS TMP"
                 strSqlCmd__ += " ORDER BY ISNULL(BarangayID,32767)"
                 GeoCodeFarmPlace(5) = QFunctions.GetScalar(strSqlCmd__, ConnectionStringMSQL)
-                If GeoCodeFarmPlace(5) = "" Then
+                If GeoCodeFarmPlace(5) = "" And strBarangay.Length > 0 Then
                     Dim intLibraryRetValue As Integer
                     intLibraryRetValue = ModGPS.CreateCommand_SProc_libPlaces(ConnectionStringMSQL, strBarangay, "Barangay", "GeoCodeFarm")
                     GeoCodeFarmPlace(5) = intLibraryRetValue.ToString

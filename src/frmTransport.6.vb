@@ -55,7 +55,8 @@ Partial Public Class frmTransport
         Catch ex As Exception
             AddRow2Grid(Now.ToShortTimeString & "| GetPlaceinDB_Unnamed   " & "|" & intErrorSection.ToString & "  " & ex.Message & "|" & Now.ToString("yyyyMMddHHmmss"), dgErrorLogs)
         End Try
-        If Not IsNothing(aryPlace) Then
+        ' A first row named PHILIPPINES leaves the array without a source, and is not counted.
+        If Not IsNothing(aryPlace) AndAlso Not IsNothing(aryPlace(3)) Then
             GeoCodeServerTransactionCounter(Array.IndexOf(GeoCodeServerAllServerName, aryPlace(3).ToUpper)) += 1
         End If
         Return aryPlace
@@ -72,8 +73,10 @@ Partial Public Class frmTransport
             Select Case intPlaceType
                 Case 1
                     sWebSite = "http://places.example/upstreet.php?id=" & strID & "&street=" & strPlace
+                    PageContents = GetPageAsString(New Uri(sWebSite))
                 Case 2
                     sWebSite = "http://places.example/upbrgy.php?id=" & strID & "&brgy=" & strPlace
+                    PageContents = GetPageAsString(New Uri(sWebSite))
                 Case 3
 
                     Dim sIpAddress As String
@@ -137,7 +140,7 @@ Partial Public Class frmTransport
             If bingResponse <> "0" Then
 
                 iStart = InStr(bingResponse, "<Location><Name>") + 16
-                If iStart = 0 Then Exit Function
+                If iStart = 16 Then Exit Function
                 iLen = InStr(bingResponse, "</Name>") - iStart
                 If iLen < 1 Then Exit Function
                 strPlace = Mid(bingResponse, iStart, iLen)
@@ -247,7 +250,7 @@ Partial Public Class frmTransport
             If bingResponse <> "0" Then
 
                 iStart = InStr(bingResponse, "<Location><Name>") + 16
-                If iStart = 0 Then Exit Function
+                If iStart = 16 Then Exit Function
                 iLen = InStr(bingResponse, "</Name>") - iStart
                 If iLen < 1 Then Exit Function
                 strPlace = Mid(bingResponse, iStart, iLen)

@@ -236,8 +236,8 @@ Partial Public Class frmTransport
             Exit Sub
         End If
 
-        ' Clicks on the row header carry column index -1 and are ignored.
-        If e.ColumnIndex < 0 Then
+        ' Clicks on the row or column headers carry index -1 and are ignored.
+        If e.ColumnIndex < 0 Or e.RowIndex < 0 Then
             Exit Sub
         End If
 

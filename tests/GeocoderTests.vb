@@ -17,7 +17,7 @@ Public Class GeocoderTests
         Assert.Equal(Scalar("SELECT id FROM libCity WHERE City = 'Makati'").ToString(), place(4).ToString())
         Assert.Equal(Scalar("SELECT id FROM libStreet WHERE Street = 'Ayala Avenue'").ToString(), place(6).ToString())
         Assert.Equal("Makati", frm.dgPlaces.Rows.Cast(Of DataGridViewRow)().Single(Function(r) r.Cells("PlaceType").Value.ToString() = "3").Cells("PlaceName").Value)
-        Assert.Equal(place(4).ToString() & "|Makati", IO.File.ReadAllLines(uploads).Skip(uploadedBefore).Single())
+        Assert.Equal({place(4).ToString() & "|Makati", place(6).ToString() & "|Ayala Avenue"}, IO.File.ReadAllLines(uploads).Skip(uploadedBefore))
         Assert.Equal("", ErrorLog(frm))
         frm.MdiParent.Close()
     End Sub
@@ -32,12 +32,18 @@ Public Class GeocoderTests
         Dim uploadedBefore As Integer = If(IO.File.Exists(uploads), IO.File.ReadAllLines(uploads).Length, 0)
         filled = CType(CallPrivate(frm, "FillBlankPlacesWithNominatim", Nothing, "14.5869", "121.0564"), String())
         Assert.Equal({"EDSA", "Wack-Wack Greenhills", "Mandaluyong", "NOMINATIMSTREETBARANGAYCITY"}, filled.Take(4))
-        ' new names are listed in the Places tab by their type; the new city goes to the tracking server
+        ' new names are listed in the Places tab by their type, and sent to the web servers
         Dim listed = frm.dgPlaces.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells("PlaceType").Value.ToString() & " " & r.Cells("PlaceName").Value.ToString()).ToList()
         Assert.Contains("1 EDSA", listed)
         Assert.Contains("2 Wack-Wack Greenhills", listed)
         Assert.Contains("3 Mandaluyong", listed)
-        Assert.Equal(filled(4) & "|Mandaluyong", IO.File.ReadAllLines(uploads).Skip(uploadedBefore).Single())
+        Assert.Equal({filled(6) & "|EDSA", filled(5) & "|Wack-Wack Greenhills", filled(4) & "|Mandaluyong"}, IO.File.ReadAllLines(uploads).Skip(uploadedBefore))
+        ' a city alias leads to the city it names
+        Exec("INSERT INTO mapPlaceName (PlaceType, WrongPlaceName, CorrectPlaceName) VALUES (3, 'Mandaluyong City', 'Mandaluyong')")
+        Assert.Equal(filled(4), CType(frm.GetPlaceByNominatimCity("<reversegeocode><city>Mandaluyong City</city></reversegeocode>"), String())(1))
+        ' a missing street counts as blank
+        filled = CType(CallPrivate(frm, "FillBlankPlacesWithNominatim", New String() {Nothing, "Bel-Air", "Makati", "Bing", "9", "1", "0", "0"}, "14.5548", "121.0245"), String())
+        Assert.Equal("Ayala Avenue", filled(0))
         filled = CType(CallPrivate(frm, "FillBlankPlacesWithNominatim", New String() {"Taft Avenue", "Malate", "MANILA", "Google", "0", "0", "0", "0"}, "14.5649", "120.9932"), String())
         Assert.Equal({"Taft Avenue", "Malate", "Manila", "NOMINATIMCITY"}, filled.Take(4))
         Assert.Equal("", ErrorLog(frm))

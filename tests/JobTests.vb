@@ -59,6 +59,13 @@ Public Class JobTests
         Assert.Equal(gpsID.ToString(), row.Cells("GPSRow").Value)
         Assert.True(CDate(Scalar("SELECT logDate FROM logSystem WHERE logName = 'SMSPARSER'")) >= started)
         Assert.Equal("0 /minute", frm.lblParseSpeed.Text)
+
+        ' a message whose GPS row has no street yet is named again, with the source that named it
+        Dim renamed As Integer = AddMessage("+639171234567", DeviceBody("14.5869", "121.0564", Now))
+        Exec("INSERT INTO GPS (MessageID, CarID, GPSTime, Latitude, Longitude, Street, Barangay, City) VALUES (@p0, @p1, GETDATE(), 14.5869, 121.0564, '0', '0', '0')", renamed, carID)
+        Poll(frm)
+        Assert.Equal("EDSA", Scalar("SELECT Street FROM GPS WHERE MessageID = @p0", renamed))
+        Assert.Equal(4, CInt(Scalar("SELECT GeolocationSource FROM GPS WHERE MessageID = @p0", renamed)))
         frm.MdiParent.Close()
     End Sub
 
@@ -268,6 +275,18 @@ Public Class JobTests
             Sub(f) Assert.Contains(vbLf & "    <road>Ayala Avenue</road>", f.txtNominatimGeocode.Text.Replace(vbCrLf, vbLf))))
         Assert.True(WhileOpen(Of smsParser.frmSearchGoogleGeocode)(Sub() frm.GoogleGeocodeToolStripMenuItem.PerformClick(),
             Sub(f) Assert.Contains(vbLf & "      <long_name>Ayala Avenue</long_name>", f.txtGoogleGeocode.Text.Replace(vbCrLf, vbLf))))
+
+        ' a right-click on a column header is ignored
+        CallPrivate(frm, "dgTransaction_CellMouseUp", frm.dgTransaction, New DataGridViewCellMouseEventArgs(1, -1, 5, 5, New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)))
+        ' with the web out of reach, the reply windows open empty
+        Dim proxy As Net.IWebProxy = Net.WebRequest.DefaultWebProxy
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("http://127.0.0.1:9")
+        Try
+            Assert.True(WhileOpen(Of smsParser.frmSearchNominatimGeocode)(Sub() frm.NominatimToolStripMenuItem.PerformClick(), Sub(f) Assert.Equal("", f.txtNominatimGeocode.Text)))
+            Assert.True(WhileOpen(Of smsParser.frmSearchGoogleGeocode)(Sub() frm.GoogleGeocodeToolStripMenuItem.PerformClick(), Sub(f) Assert.Equal("", f.txtGoogleGeocode.Text)))
+        Finally
+            Net.WebRequest.DefaultWebProxy = proxy
+        End Try
         frm.MdiParent.Close()
     End Sub
 
@@ -306,6 +325,11 @@ Public Class JobTests
         SetField(grid, "isCurrentCellDirty", True)
         CallPrivate(frm, "dgGeoCodeServer_CurrentCellDirtyStateChanged", grid, EventArgs.Empty)
         Assert.Equal(4, CInt(Scalar("SELECT Proportion FROM GeoCodeServer WHERE Server = 'BING'")))
+        ' a cleared number is saved as 0
+        bing.Cells("SortOrder").Value = DBNull.Value
+        SetField(grid, "isCurrentCellDirty", True)
+        CallPrivate(frm, "dgGeoCodeServer_CurrentCellDirtyStateChanged", grid, EventArgs.Empty)
+        Assert.Equal(0, CInt(Scalar("SELECT SortOrder FROM GeoCodeServer WHERE Server = 'BING'")))
 
         ' a double-click opens the add/edit dialog, whose save reaches the table
         Assert.True(WhileOpen(Of smsParser.frmAddNewGeoCodeServer)(Sub() CallPrivate(frm, "dgGeoCodeServer_DoubleClick", grid, EventArgs.Empty),
@@ -326,10 +350,11 @@ Public Class JobTests
                     Assert.Equal(9, f.clbBackupServer.Items.Count)
                     Assert.Equal(0, f.clbBackupServer.CheckedItems.Count)
                     f.txtGeoCodeServer.Text = "DB"
+                    f.clbBackupServer.SetItemChecked(f.clbBackupServer.Items.IndexOf("BING"), True)
                     f.btnSave.PerformClick()
                 End Sub))
         End Using
-        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM GeoCodeServer WHERE Server = 'DB'")))
+        Assert.Equal("BING", Scalar("SELECT ServerBackup FROM GeoCodeServer WHERE Server = 'DB'"))
         mdi.Close()
     End Sub
 

@@ -1,9 +1,9 @@
 ' Stand-in for the web services that smsParser asks at fixed URLs, which these machines can't
 ' reach: an HTTP proxy on 127.0.0.1 that answers as the Google, Nominatim, Bing, Yahoo and
-' GeoCodeFarm reverse geocoders and as the tracking server that receives new cities. Each answer is
-' computed from the request: the nearest place in the places file (by great-circle distance, within
-' 2 km) in the shape that the program's parser for that service reads; nothing near gives the
-' service's no-result answer. https requests arrive as CONNECT and are answered under a certificate
+' GeoCodeFarm reverse geocoders and as the servers that receive new cities, streets and barangays
+' (a line "id|name" each in the --record file). Each answer is computed from the request: the
+' nearest place in the places file (by great-circle distance, within 2 km) in the shape that the
+' program's parser for that service reads; nothing near gives the service's no-result answer. https requests arrive as CONNECT and are answered under a certificate
 ' for the host, signed by an authority that this program makes at start and writes to --ca-out.
 ' Usage: geocoder [--port 8888] [--places places.csv] [--ca-out ca.crt] [--record uploads.txt]
 Imports System.Globalization
@@ -165,9 +165,11 @@ Module Program
             Return Yahoo(Nearest(ll(0), ll(1)))
         ElseIf host = "www.geocode.farm" AndAlso path.StartsWith("/v3/xml/reverse") Then
             Return GeoCodeFarm(Nearest(q("lat"), q("lon")))
-        ElseIf host = "tracking.example" AndAlso path.StartsWith("/root/city.php") Then
+        ElseIf (host = "tracking.example" AndAlso path.StartsWith("/root/city.php")) OrElse
+            (host = "places.example" AndAlso (path.StartsWith("/upstreet.php") OrElse path.StartsWith("/upbrgy.php"))) Then
+            Dim name As String = If(q.ContainsKey("city"), q("city"), If(q.ContainsKey("street"), q("street"), q("brgy")))
             SyncLock recordLock
-                File.AppendAllText(recordPath, q("id") & "|" & q("city") & vbLf)
+                File.AppendAllText(recordPath, q("id") & "|" & name & vbLf)
             End SyncLock
             Return "OK"
         End If
