@@ -221,7 +221,7 @@ Partial Public Class frmTransport
                 sqlCmd &= " ORDER BY ISNULL(CityID,32767)"
                 strWhole(1) = QFunctions.GetScalar(sqlCmd, ConnectionStringMSQL)
 
-                If strWhole(1) = "" Then '' Create New Place here
+                If strWhole(1) = "" And strNewPlace.Length > 0 Then '' Create New Place here
                     Dim intLibraryRetValue As Integer
                     intLibraryRetValue = ModGPS.CreateCommand_SProc_libPlaces(ConnectionStringMSQL, strNewPlace, "City", "Nominatim")
                     Call UploadPlace2WebServer(intLibraryRetValue, strNewPlace, 3)
