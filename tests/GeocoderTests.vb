@@ -5,8 +5,7 @@ Public Class GeocoderTests
     <Fact>
     Public Sub GoogleReplyGivesNamesAndIDsAndSendsTheNewCity()
         Reset()
-        Dim uploads As String = IO.Path.Combine(If(Environment.GetEnvironmentVariable("STUBS_STATE"), "/tmp/smsparser-stubs"), "uploads.txt")
-        Dim uploadedBefore As Integer = If(IO.File.Exists(uploads), IO.File.ReadAllLines(uploads).Length, 0)
+        Dim uploadedBefore As Integer = Uploads().Length
         Dim frm = OpenTransporter()
         Click(frm.btnRefreshGeoCodeServerList)
         Dim place As String() = CType(frm.GetPlaceByGoogle("14.5548", "121.0245", 0), String())
@@ -17,7 +16,7 @@ Public Class GeocoderTests
         Assert.Equal(Scalar("SELECT id FROM libCity WHERE City = 'Makati'").ToString(), place(4).ToString())
         Assert.Equal(Scalar("SELECT id FROM libStreet WHERE Street = 'Ayala Avenue'").ToString(), place(6).ToString())
         Assert.Equal("Makati", frm.dgPlaces.Rows.Cast(Of DataGridViewRow)().Single(Function(r) r.Cells("PlaceType").Value.ToString() = "3").Cells("PlaceName").Value)
-        Assert.Equal({place(4).ToString() & "|Makati", place(6).ToString() & "|Ayala Avenue"}, IO.File.ReadAllLines(uploads).Skip(uploadedBefore))
+        Assert.Equal({place(4).ToString() & "|Makati", place(6).ToString() & "|Ayala Avenue"}, Uploads().Skip(uploadedBefore))
         Assert.Equal("", ErrorLog(frm))
         frm.MdiParent.Close()
     End Sub
@@ -28,8 +27,7 @@ Public Class GeocoderTests
         Dim frm = OpenTransporter()
         Dim filled As String() = CType(CallPrivate(frm, "FillBlankPlacesWithNominatim", New String() {"", "", "Makati", "Google", "9", "", "", "0"}, "14.5548", "121.0245"), String())
         Assert.Equal({"Ayala Avenue", "Bel-Air", "Makati", "NOMINATIMSTREETBARANGAY", "9", "1", "1", "0"}, filled)
-        Dim uploads As String = IO.Path.Combine(If(Environment.GetEnvironmentVariable("STUBS_STATE"), "/tmp/smsparser-stubs"), "uploads.txt")
-        Dim uploadedBefore As Integer = If(IO.File.Exists(uploads), IO.File.ReadAllLines(uploads).Length, 0)
+        Dim uploadedBefore As Integer = Uploads().Length
         filled = CType(CallPrivate(frm, "FillBlankPlacesWithNominatim", Nothing, "14.5869", "121.0564"), String())
         Assert.Equal({"EDSA", "Wack-Wack Greenhills", "Mandaluyong", "NOMINATIMSTREETBARANGAYCITY"}, filled.Take(4))
         ' new names are listed in the Places tab by their type, and sent to the web servers
@@ -37,7 +35,7 @@ Public Class GeocoderTests
         Assert.Contains("1 EDSA", listed)
         Assert.Contains("2 Wack-Wack Greenhills", listed)
         Assert.Contains("3 Mandaluyong", listed)
-        Assert.Equal({filled(6) & "|EDSA", filled(5) & "|Wack-Wack Greenhills", filled(4) & "|Mandaluyong"}, IO.File.ReadAllLines(uploads).Skip(uploadedBefore))
+        Assert.Equal({filled(6) & "|EDSA", filled(5) & "|Wack-Wack Greenhills", filled(4) & "|Mandaluyong"}, Uploads().Skip(uploadedBefore))
         ' a city alias leads to the city it names
         Exec("INSERT INTO mapPlaceName (PlaceType, WrongPlaceName, CorrectPlaceName) VALUES (3, 'Mandaluyong City', 'Mandaluyong')")
         Assert.Equal(filled(4), CType(frm.GetPlaceByNominatimCity("<reversegeocode><city>Mandaluyong City</city></reversegeocode>"), String())(1))

@@ -53,6 +53,14 @@ Public Module TestDb
     End Sub
 
     ''' <summary>
+    ''' The lines ("id|name") that the web stand-in has recorded for the places sent to it.
+    ''' </summary>
+    Public Function Uploads() As String()
+        Dim path As String = IO.Path.Combine(If(Environment.GetEnvironmentVariable("STUBS_STATE"), "/tmp/smsparser-stubs"), "uploads.txt")
+        Return If(IO.File.Exists(path), IO.File.ReadAllLines(path), New String() {})
+    End Function
+
+    ''' <summary>
     ''' Only the named servers take turns, each with its proportion.
     ''' </summary>
     Public Sub Rotation(ParamArray serverProportion() As Object)

@@ -3,8 +3,9 @@
 ' GeoCodeFarm reverse geocoders and as the servers that receive new cities, streets and barangays
 ' (a line "id|name" each in the --record file). Each answer is computed from the request: the
 ' nearest place in the places file (by great-circle distance, within 2 km) in the shape that the
-' program's parser for that service reads; nothing near gives the service's no-result answer. https requests arrive as CONNECT and are answered under a certificate
-' for the host, signed by an authority that this program makes at start and writes to --ca-out.
+' program's parser for that service reads; nothing near gives the service's no-result answer.
+' https requests arrive as CONNECT and are answered under a certificate for the host, signed by an
+' authority that this program makes at start and writes to --ca-out.
 ' Usage: geocoder [--port 8888] [--places places.csv] [--ca-out ca.crt] [--record uploads.txt]
 Imports System.Globalization
 Imports System.IO
