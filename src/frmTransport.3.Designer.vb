@@ -1,4 +1,0 @@
-Partial Class frmTransport
-    Inherits System.Windows.Forms.Form
-
-End Class
