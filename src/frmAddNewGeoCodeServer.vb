@@ -3,7 +3,7 @@ Public Class frmAddNewGeoCodeServer
     Public QFunctions As New qlib.QClass
     Dim dgRow As DataGridViewRow
     Dim intID As Integer
-    Private Sub frmAddNewGPSUser_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAddNewGeoCodeServer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         btnSave.Enabled = False
         QFunctions.ConnectionStringMSQL = ConnectionStringMSQL

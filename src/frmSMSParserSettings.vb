@@ -5,7 +5,7 @@ Imports System.Data.SqlClient
 ''' reaches zero.
 ''' </summary>
 Public Class frmSMSParserSettings
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSMSParserSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         txtDBAttachFile.Text = My.Settings.dbAttachFile
         txtInitialCatalog.Text = My.Settings.InitialCatalog
@@ -32,7 +32,7 @@ Public Class frmSMSParserSettings
         End If
     End Sub
 
-    Private Sub lblConnectionTime_Click(sender As Object, e As EventArgs) Handles lblCountDown.Click
+    Private Sub lblCountDown_Click(sender As Object, e As EventArgs) Handles lblCountDown.Click
         ' stop the timer by pressing or tapping the label
         lblCountDown.ForeColor = Color.Red
         ' With the timer stopped, the form stays open until Proceed is clicked.

@@ -21,8 +21,8 @@ Partial Public Class frmTransport
         'GET THE DISTANCE
         strDistance = (nudMetersNear.Value / 1000).ToString
         Dim strSql As String = ""
-        Dim strGPSynamic As String
-        strGPSynamic = FindthegpsGeoCodeLookUpTable(_strLatitude:=strLatitude)
+        Dim strGPSDynamic As String
+        strGPSDynamic = FindthegpsGeoCodeLookUpTable(_strLatitude:=strLatitude)
         Try
             strSql = " "
             strSql &= " SELECT TOP 1 * FROM ("
@@ -34,7 +34,7 @@ Partial Public Class frmTransport
             strSql &= " 2) + COS( @Latitude * pi()/180 ) * COS(abs(dest.latitude) * "
             strSql &= " pi()/180) * POWER(SIN(( @Longitude  - dest.longitude) * "
             strSql &= " pi()/180 / 2), 2) )) as distance"
-            strSql &= " FROM (" & strGPSynamic & ") dest "
+            strSql &= " FROM (" & strGPSDynamic & ") dest "
             strSql &= " WHERE GeocodeLocationDistance < 0.005  "
             strSql &= " ORDER BY Distance "
             strSql &= " ) AS TMP "
@@ -139,11 +139,11 @@ Partial Public Class frmTransport
         Dim strDistance As String
         '' GET THE DISTANCE
         strDistance = (_intDistance / 1000).ToString
-        Dim strGPSynamic As String
+        Dim strGPSDynamic As String
         Dim strSql As String = ""
         Dim strAddresses(7) As String
         If chkDispersedGeoCodeTables.Checked = True Then
-            strGPSynamic = FindthegpsGeoCodeLookUpTable(_strLatitude:=strLatitude)
+            strGPSDynamic = FindthegpsGeoCodeLookUpTable(_strLatitude:=strLatitude)
         End If
         Try
             strSql = " "
@@ -154,7 +154,7 @@ Partial Public Class frmTransport
             strSql &= " pi()/180) * POWER(SIN(( @Longitude  - dest.longitude) * "
             strSql &= " pi()/180 / 2), 2) )) as distance"
             If chkDispersedGeoCodeTables.Checked = True Then
-                strSql &= " FROM (" & strGPSynamic & ") dest "
+                strSql &= " FROM (" & strGPSDynamic & ") dest "
             Else
                 strSql &= " FROM  gpsGeoCodeLookup  dest "
             End If
@@ -227,7 +227,7 @@ Partial Public Class frmTransport
         Dim strAddresses As Object = Nothing
         Dim _strResults(1) As String
         Dim myString As String = ""
-        Dim strGPSynamic As String = FindthegpsGeoCodeLookUpTable(_strLatitude:=_strLatitude)
+        Dim strGPSDynamic As String = FindthegpsGeoCodeLookUpTable(_strLatitude:=_strLatitude)
         Try
 
             Select Case _strPlaceType.ToUpper
@@ -248,7 +248,7 @@ Partial Public Class frmTransport
                 "  - abs(dest.latitude)) * pi()/180 / 2),  2) + COS( " & _
                 "@Latitude" & "* pi()/180 ) "
             strSql = strSql & " * COS(abs(dest.latitude) *  pi()/180) * POWER(SIN(( " & "@Longitude" & " - dest.longitude) *  pi()/180 / 2), 2) )) "
-            strSql = strSql & " AS distance FROM (" & strGPSynamic & ")  " & _
+            strSql = strSql & " AS distance FROM (" & strGPSDynamic & ")  " & _
                 " dest    "
             strSql = strSql & " ORDER BY Distance  ) AS TMP  WHERE  (City NOT IN ( '' ,'0') "
             strSql = strSql & " AND TMP.Barangay NOT IN ( '' ,'0') AND TMP.Street NOT IN ( '' ,'0')) "
