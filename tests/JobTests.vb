@@ -6,7 +6,7 @@ Imports System.Text.RegularExpressions
 ''' </summary>
 Public Class JobTests
     <Fact>
-    Public Sub J01_StartUpDialogsThenMainWindowWithTransporter()
+    Public Sub StartUpDialogsThenMainWindowWithTransporter()
         Reset()
         smsParser.Module1.ConnectionStringMSQL = "Server=127.0.0.1,1;Database=GPS;User Id=gps;Password=gps"
         AddCar("ABC123", "+639171234567")
@@ -28,7 +28,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J02_DeviceMessageBecomesGpsRowAndLastKnownPlace()
+    Public Sub DeviceMessageBecomesGpsRowAndLastKnownPlace()
         Reset()
         Dim carID As Integer = AddCar("ABC123", "+639171234567")
         Dim gpsTime As Date = Now.AddMinutes(-1)
@@ -70,7 +70,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J03_AppMessageChunksBecomePositionMessages()
+    Public Sub AppMessageChunksBecomePositionMessages()
         Reset()
         AddCar("APP001", "+639170000003", 2)
         Dim messageID As Integer = AddMessage("+639170000003", "wdw4ccx7g5rg a1A wdw4fxqwfe4rb2B")
@@ -102,7 +102,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J04_UnusableMessagesAreMarked()
+    Public Sub UnusableMessagesAreMarked()
         Reset()
         Rotation("DB05", 1)
         AddCar("BAD001", "+639170000004")
@@ -124,7 +124,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J05_SecondMessageAtTheLastKnownPositionReusesThePlace()
+    Public Sub SecondMessageAtTheLastKnownPositionReusesThePlace()
         Reset()
         AddCar("STILL01", "+639170000005")
         Dim first As Integer = AddMessage("+639170000005", DeviceBody("14.5548", "121.0245", Now.AddMinutes(-2)))
@@ -147,7 +147,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J06_RotationSpendsProportionsAndCountsRequests()
+    Public Sub RotationSpendsProportionsAndCountsRequests()
         Reset()
         Rotation("GOOGLE", 2, "GEOCODEFARM", 1)
         AddCar("ROT001", "+639170000006")
@@ -175,7 +175,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J07_DontUseInternetSkipsWebGeocoders()
+    Public Sub DontUseInternetSkipsWebGeocoders()
         Reset()
         Rotation("GOOGLE", 1)
         AddCar("OFF001", "+639170000007")
@@ -194,7 +194,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J08_TransporterControlsSaveTheirSettings()
+    Public Sub TransporterControlsSaveTheirSettings()
         Reset()
         Dim frm = OpenTransporter()
         frm.nudMetersNear.Value = 7
@@ -235,7 +235,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J09_UpdatePlacesRenamesStreetZeroRowsThroughYahoo()
+    Public Sub UpdatePlacesRenamesStreetZeroRowsThroughYahoo()
         Reset()
         Exec("INSERT INTO GPS (Latitude, Longitude, Street, Barangay, City) VALUES (14.5875, 121.0760, '0', '0', '0'), (14.5548, 121.0245, 'Ayala Avenue', 'Bel-Air', 'Makati')")
         Dim frm = OpenTransporter()
@@ -252,7 +252,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J10_RowMenuShowsPlaceNearestPointsAndReplies()
+    Public Sub RowMenuShowsPlaceNearestPointsAndReplies()
         Reset()
         AddCar("MNU001", "+639170000010")
         AddMessage("+639170000010", DeviceBody("14.5548", "121.0245", Now))
@@ -291,7 +291,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J11_GpsFrequencyListsTheCars()
+    Public Sub GpsFrequencyListsTheCars()
         Reset()
         AddCar("FRQ001", "+639170000011")
         AddCar("FRQ002", "+639170000012")
@@ -304,7 +304,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J12_GeoCodeServerManagerShowsAndSavesServers()
+    Public Sub GeoCodeServerManagerShowsAndSavesServers()
         Reset()
         Exec("INSERT INTO GeoCodeTransaction (TransactionDate, GeocodeCount, GeoCodeLimit, Devicecount, Server) VALUES (GETDATE(), 5, 2500, 1, 'BING')")
         Dim mdi = StartMainWindow()
@@ -359,7 +359,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J13_PendingListsTodaysUnparsedMessagesAndRerunsTheQuery()
+    Public Sub PendingListsTodaysUnparsedMessagesAndRerunsTheQuery()
         Reset()
         AddCar("PND001", "+639170000013")
         AddMessage("+639170000013", DeviceBody("14.5548", "121.0245", Now))
@@ -376,7 +376,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub J14_TitleCountsTheTimeSinceTheTransporterStarted()
+    Public Sub TitleCountsTheTimeSinceTheTransporterStarted()
         Reset()
         Dim frm = OpenTransporter()
         SetField(frm, "dteTimeStarted", Now.AddHours(-2).AddMinutes(-3).AddSeconds(-30))
